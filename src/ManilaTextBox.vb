@@ -1,0 +1,520 @@
+Imports System
+Imports System.Windows.Forms
+Imports System.Drawing
+
+<Obsolete("Use ManilaNewTextBox instead")> Partial Public Class ManilaTextBox
+
+    Inherits Control
+
+    ' attributo per blind
+    Private m_Show As Boolean = True
+    ''' <summary>
+    ''' Each tick flips m_Show, so with 500 ms the cursor shows for half a second and hides for half
+    ''' a second. The timer runs only while the control has focus.
+    ''' </summary>
+    WithEvents Cursor As New Timer
+    ''' <summary>
+    ''' Off-screen frame. Background, selection, text and cursor are drawn here first, then copied
+    ''' to the screen in one call. OnResize replaces it at the real size.
+    ''' </summary>
+    Dim Buff As New Bitmap(Width, Height)
+    Dim Bbuff As Graphics
+
+    ''' <summary>
+    ''' Index of the first visible character when the text is wider than the box. OnPaint sets it,
+    ''' and the hit-testing functions read it, so their results depend on the last paint.
+    ''' </summary>
+    Dim Override As Integer = 0
+
+    Sub New()
+        MyBase.New()
+        Cursor.Interval = 500
+        Bbuff = Drawing.Graphics.FromImage(Buff)
+    End Sub
+
+
+    Public Sub Blind() Handles Cursor.Tick
+        m_Show = Not m_Show
+        Invalidate()
+    End Sub
+
+    Protected Overrides Sub OnClick(ByVal e As System.EventArgs)
+        MyBase.OnClick(e)
+        Focus()
+    End Sub
+
+    ''' <summary>
+    ''' The background goes into the buffer, not e.Graphics. The clear comes first because magenta
+    ''' pixels in the skin are keyed out and let BackColor show through. The QVGA source (224x25) is
+    ''' half the VGA one (448x50), the same heights OnResize forces.
+    ''' </summary>
+    Protected Overrides Sub OnPaintBackground(ByVal e As System.Windows.Forms.PaintEventArgs)
+
+        Bbuff.Clear(BackColor)
+
+        Dim ImAtt As New Imaging.ImageAttributes
+
+        ImAtt.SetColorKey(Color.Magenta, Color.Magenta)
+
+        If ScreenIsVGA() Then
+            Bbuff.DrawImage(My.Resources.ImagesTextBox.TextBoxBack, ClientRectangle, 0, 0, 448, 50, GraphicsUnit.Pixel, ImAtt)
+        Else
+            Bbuff.DrawImage(My.Resources.ImagesTextBox.TextBoxBack_q, ClientRectangle, 0, 0, 224, 25, GraphicsUnit.Pixel, ImAtt)
+        End If
+
+    End Sub
+
+    Protected Overrides Sub OnPaint(ByVal e As System.Windows.Forms.PaintEventArgs)
+
+        If ScreenIsVGA() Then
+            ' Inset of 10 px (VGA) or 5 px (QVGA) on every side keeps text, selection and cursor
+            ' off the skin border. For example, Width 200, Height 50 gives a clip from x 10 to
+            ' 190, 30 px tall, the same height as the selection bar.
+            Bbuff.Clip = New Region(New Rectangle(10, 10, Width - 20, Height - 20))
+        Else
+            Bbuff.Clip = New Region(New Rectangle(5, 5, Width - 10, Height - 10))
+        End If
+
+        'inserire il parametro con il testo da scrivire e rettangoli ..... 237 224 134
+        If SelectStart <> SelectEnd Then
+            Dim B As Integer
+            Dim D As Integer
+
+            D = GetPointByIndex(SelectStart, e.Graphics)
+            B = GetPointByIndex(SelectEnd, e.Graphics)
+            If ScreenIsVGA() Then
+                Bbuff.FillRectangle(New SolidBrush(System.Drawing.Color.Gray), D, 10, B - D, 30)
+            Else
+                Bbuff.FillRectangle(New SolidBrush(System.Drawing.Color.Gray), D, 5, B - D, 15)
+            End If
+        End If
+        Dim X As New SizeF
+
+        X = e.Graphics.MeasureString(T, Font)
+        ' Text too wide: walk back from the last character, adding widths while the total stays
+        ' under Width - 20, and show only that tail. For example, Width 200 with 25 characters of
+        ' 10 px each: 17 fit (170 px), so J = 8 and drawing starts at index 8.
+        If X.Width > Width - 20 Then
+            Dim J As Integer = 0
+            Dim D As Integer = 0
+            Dim Y As Integer
+            For Y = T.Length - 1 To 0 Step -1
+                If D + e.Graphics.MeasureString(T.Substring(Y, 1), Font).Width < Width - 20 Then
+                    D += e.Graphics.MeasureString(T.Substring(Y, 1), Font).Width
+                    J = Y
+                Else
+                    Exit For
+                End If
+            Next
+            Override = J
+            If ScreenIsVGA() Then
+                Bbuff.DrawString(T.Substring(J), Font, New SolidBrush(ForeColor), 10, 10)
+            Else
+                Bbuff.DrawString(T.Substring(J), Font, New SolidBrush(ForeColor), 5, 5)
+            End If
+        Else
+            Override = 0
+            If ScreenIsVGA() Then
+                Bbuff.DrawString(T, Font, New SolidBrush(ForeColor), 10, 10)
+            Else
+                Bbuff.DrawString(T, Font, New SolidBrush(ForeColor), 5, 5)
+            End If
+        End If
+
+        ' The cursor is drawn only in the "on" half of the blink and only while focused. Past the
+        ' right inset it is pinned just inside the border.
+        If m_Show And Cursor.Enabled Then
+            If ScreenIsVGA() Then
+                If cursorpos <= Width - 10 Then
+                    Bbuff.DrawLine(New Pen(Color.Black), cursorpos, 10, cursorpos, Height - 10)
+                Else
+                    Bbuff.DrawLine(New Pen(Color.Black), Width - 11, 10, Width - 11, Height - 10)
+                End If
+            Else
+                If cursorpos <= Width - 10 Then
+                    Bbuff.DrawLine(New Pen(Color.Black), cursorpos, 5, cursorpos, Height - 5)
+                Else
+                    Bbuff.DrawLine(New Pen(Color.Black), Width - 6, 5, Width - 6, Height - 5)
+                End If
+            End If
+        End If
+        e.Graphics.DrawImage(Buff, 0, 0)
+
+
+    End Sub
+    Private T As String
+    Public Overrides Property Text() As String
+        Get
+            Return T
+        End Get
+        Set(ByVal Value As String)
+            ' Repaints only on a real change. VB compares Nothing as an empty string here.
+            If T <> Value Then
+                T = Value
+                Invalidate()
+            End If
+        End Set
+    End Property
+
+    ''' <summary>
+    ''' Converts an x coordinate to a character index. Anything at or left of x 10 gives 0. Past the
+    ''' last character it gives T.Length - 1 + Override.
+    ''' </summary>
+    Public Function GetIndexByPoint(ByVal XCoord As Integer, ByVal G As Graphics) As Integer
+        Dim I, X As Integer
+
+        Dim X1, X2 As Integer
+        Dim Y11 As Integer = 10
+        If Not ScreenIsVGA() Then
+            Y11 = 5
+        End If
+
+        If XCoord <= 10 Then
+            Return 0
+        Else
+            I = 0
+            For X = I To T.Length - 2
+                X1 = G.MeasureString(T.Substring(X, 1), Font).Width
+                X2 = G.MeasureString(T.Substring(X + 1, 1), Font).Width
+                If XCoord >= Y11 + X1 And XCoord <= Y11 + X2 + X1 Then
+                    If X > 0 Then
+                        Return X - 1
+                    Else
+                        Return 0
+                    End If
+                Else
+                    Y11 += X1
+                End If
+            Next X
+            Return T.Length - 1 + Override
+        End If
+    End Function
+    Dim SelStart As Integer = 0
+    ''' <summary>
+    ''' Returns a pixel x for the cursor, not an index. When UpdateSelection is True, SelStart is
+    ''' also moved to the matching index. A hit before the first visible character gives the left
+    ''' inset.
+    ''' </summary>
+    Public Function GetCurrentPos(ByVal XCoord As Integer, ByVal G As Graphics, ByVal UpdateSelection As Boolean) As Integer
+        Dim YD As Integer = 10
+        If Not ScreenIsVGA() Then
+            YD = 5
+        End If
+        If XCoord <= YD Then
+            If UpdateSelection Then
+                SelStart = 0
+            End If
+            Return YD
+        End If
+        Dim X, X1, X2 As Integer
+        For X = 0 + Override To T.Length - 2
+            X1 = G.MeasureString(T.Substring(X, 1), Font).Width
+            X2 = G.MeasureString(T.Substring(X + 1, 1), Font).Width
+            If XCoord >= YD + X1 And XCoord <= YD + X2 + X1 Then
+                If UpdateSelection Then
+                    SelStart = X - 1 + Override
+                End If
+                Return YD
+            Else
+                YD += X1
+            End If
+        Next X
+        If UpdateSelection Then
+            SelStart = T.Length - 1 + Override
+        End If
+        ' The text needs at least one character here.
+        Return YD + G.MeasureString(T(T.Length - 1), Font).Width
+    End Function
+
+
+    ''' <summary>
+    ''' SelStart (index) and cursorpos (pixel x) must always change together. This is the single
+    ''' place that sets both.
+    ''' </summary>
+    Public Sub SetCurrentPos(ByVal NumChar As Integer, ByVal G As Graphics)
+        SelStart = NumChar
+        cursorpos = GetPointByIndex(NumChar, G)
+
+    End Sub
+
+    ''' <summary>
+    ''' Sums widths from Override through NumChar inclusive, so the result is the right edge of that
+    ''' character. For example, in VGA with Override 0 and 8 px characters, NumChar 2 gives 10 + 24
+    ''' = 34. An index past the end stops at the end of the text.
+    ''' </summary>
+    Public Function GetPointByIndex(ByVal NumChar As Integer, ByVal G As Graphics) As Integer
+        Dim YD As Integer = 10
+        If Not ScreenIsVGA() Then
+            YD = 5
+        End If
+        If T = "" Then
+            Return YD
+        End If
+        Dim X As Integer
+        If NumChar <= T.Length - 1 Then
+            For X = 0 + Override To NumChar
+                YD += G.MeasureString(T.Substring(X, 1), Font).Width
+            Next X
+        Else
+            For X = 0 + Override To T.Length - 1
+                YD += G.MeasureString(T.Substring(X, 1), Font).Width
+            Next X
+        End If
+        Return YD
+    End Function
+
+    Dim cursorpos As Object = 0
+
+    Dim whendown As New Point()
+    Public Sub Copy()
+        If SelectStart <> SelectEnd Then
+
+            Clipboard.SetDataObject(T)
+        End If
+    End Sub
+    Public Sub Delete()
+        If SelectStart <> SelectEnd Then
+            ' Removes the characters after SelectStart up to and including SelectEnd. For example,
+            ' 2 and 5 remove indices 3, 4 and 5.
+            T = T.Remove(SelectStart + 1, SelectEnd - SelectStart)
+        End If
+        Invalidate()
+    End Sub
+    Public Sub Cut()
+        Copy()
+        Delete()
+    End Sub
+    Public Sub Paste()
+        Delete()
+        Dim C1 As String = GetClipboardText()
+        Dim X As Integer
+        ' Each pasted character goes through the same path as typing, so insertion and cursor
+        ' movement follow the key rules. A backspace or tab character in the clipboard acts as
+        ' that key.
+        For X = 0 To C1.Length - 1
+            Dim E As New KeyPressEventArgs(C1.Chars(X))
+            OnKeyPress(E)
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' Equal values mean no selection. 0, 0 is the cleared state.
+    ''' </summary>
+    Private SelectStart As Integer = 0
+    Private SelectEnd As Integer = 0
+
+    Protected Overrides Sub OnMouseUp(ByVal e As System.Windows.Forms.MouseEventArgs)
+        MyBase.OnMouseUp(e)
+
+        ' A 1x1 bitmap supplies a Graphics for MeasureString outside a paint event.
+        Dim Yx As New Bitmap(1, 1)
+        Dim Gh As Graphics = Drawing.Graphics.FromImage(Yx)
+        ' Same cursor x at press and release is a tap: place the cursor and clear the selection.
+        ' Otherwise the two x values are ordered so SelectStart <= SelectEnd before being turned
+        ' into indices.
+        If GetCurrentPos(e.X, Gh, False) = GetCurrentPos(whendown.X, Gh, False) Then
+            cursorpos = GetCurrentPos(e.X, Gh, True)
+            SelectStart = 0
+            SelectEnd = 0
+            doing = -1
+        Else
+            If e.X < whendown.X Then
+                SelectStart = e.X
+                SelectEnd = whendown.X
+            Else
+                SelectStart = whendown.X
+                SelectEnd = e.X
+            End If
+            SelectStart = GetIndexByPoint(SelectStart, Gh)
+            SelectEnd = GetIndexByPoint(SelectEnd, Gh)
+            SetCurrentPos(SelectEnd, Gh)
+        End If
+        Gh.Dispose()
+        Invalidate()
+    End Sub
+
+    ''' <summary>
+    ''' -1 means no Shift selection in progress, 0 means growing leftwards, 1 means growing
+    ''' rightwards. The opposite Shift arrow then shrinks the selection from the other end.
+    ''' </summary>
+    Dim doing As Integer = -1
+
+    Protected Overrides Sub OnKeyUp(ByVal e As System.Windows.Forms.KeyEventArgs)
+        MyBase.OnKeyUp(e)
+        Dim Yx As New Bitmap(1, 1)
+        Dim Gh As Graphics = Drawing.Graphics.FromImage(Yx)
+        If e.Shift = False Then
+            If e.KeyData = Keys.Left Then
+                If SelStart <> 0 Then
+                    SetCurrentPos(SelStart - 1, Gh)
+                Else
+                    SetCurrentPos(0, Gh)
+                End If
+                SelectStart = 0
+                SelectEnd = 0
+            ElseIf e.KeyData = Keys.Right Then
+                If SelStart <> T.Length - 1 Then
+                    SetCurrentPos(SelStart + 1, Gh)
+                End If
+                SelectStart = 0
+                SelectEnd = 0
+            End If
+
+            doing = -1
+        ElseIf e.KeyData = Keys.Left + Keys.Shift Then
+            If doing <> 1 Then
+                If SelectStart = 0 And SelectEnd = 0 Then
+                    SelectStart = SelStart - 1
+                Else
+                    SelectStart = SelectStart - 1
+                End If
+                If SelectEnd = 0 Then
+                    SelectEnd = SelStart
+                End If
+                doing = 0
+            Else
+                SelectEnd = SelectEnd - 1
+                SetCurrentPos(SelStart + 1, Gh)
+            End If
+        ElseIf e.KeyData = Keys.Right + Keys.Shift Then
+            If doing <> 0 Then
+                If SelStart <> T.Length - 1 Then
+                    If SelectStart = 0 Then
+                        SelectStart = SelStart
+                    End If
+                    If SelectEnd = 0 Then
+                        SelectEnd = SelectStart
+                    End If
+                    SelectEnd = SelectEnd + 1
+                    SetCurrentPos(SelStart + 1, Gh)
+                End If
+                doing = 1
+            Else
+                SelectStart = SelectStart + 1
+            End If
+        End If
+        Invalidate()
+        Gh.Dispose()
+    End Sub
+
+    Protected Overrides Sub OnKeyPress(ByVal e As System.Windows.Forms.KeyPressEventArgs)
+        MyBase.OnKeyPress(e)
+        Dim Y As Integer
+        If ScreenIsVGA() Then
+            Y = 10
+        Else
+            Y = 5
+        End If
+
+        If e.KeyChar = vbBack Then
+            ' Cursor at the left inset: nothing before it to delete.
+            If cursorpos <= Y Then
+                Return
+            End If
+            Dim Yx As New Bitmap(1, 1)
+            Dim Gh As Graphics = Drawing.Graphics.FromImage(Yx)
+
+            If SelectStart <> SelectEnd Then
+                Dim Si, Se As Integer
+                Si = SelectStart
+                Se = SelectEnd
+                T = T.Remove(Si + 1, Se - Si)
+                SelectStart = 0
+                SelectEnd = 0
+                If SelStart > Si Then
+                    ' Works out to Si. The cursor moves back only if it was after the removed
+                    ' range.
+                    SetCurrentPos(SelStart - (SelStart - Si), Gh)
+                End If
+            Else
+                T = T.Remove(SelStart, 1)
+                SetCurrentPos(SelStart - 1, Gh)
+            End If
+            Gh.Dispose()
+        ElseIf e.KeyChar = vbCr Then
+            Return
+        ElseIf e.KeyChar = vbTab Then
+            ' Tab moves focus forward to the next control, wrapping at the end.
+            MyBase.SelectNextControl(Me, True, False, False, True)
+        Else
+            Dim Yx As New Bitmap(1, 1)
+            Dim Gh As Graphics = Drawing.Graphics.FromImage(Yx)
+            Dim Done As Boolean = False
+            If SelectStart <> SelectEnd Then
+                Dim Si, Se As Integer
+                Si = SelectStart
+                Se = SelectEnd
+                T = T.Remove(Si + 1, Se - Si)
+                Done = True
+                SelectStart = 0
+                SelectEnd = 0
+                If SelStart > Si Then
+                    SetCurrentPos(SelStart - (SelStart - Si) + 1, Gh)
+                End If
+            End If
+            ' Inserts after SelStart, or appends at the last index. The cursor advances one place
+            ' unless a selection was just replaced.
+            If SelStart <> T.Length - 1 Then
+                If SelStart + 1 <= T.Length - 1 Then
+                    T = T.Insert(SelStart + 1, e.KeyChar)
+
+                Else
+                    T += e.KeyChar
+                End If
+                If Done = False Then
+                    SetCurrentPos(SelStart + 1, Gh)
+                Else
+                    SetCurrentPos(SelStart, Gh)
+                End If
+            Else
+                T += e.KeyChar
+                If Done = False Then
+                    SetCurrentPos(SelStart + 1, Gh)
+                Else
+                    SetCurrentPos(SelStart, Gh)
+                End If
+            End If
+            Gh.Dispose()
+        End If
+        Invalidate()
+
+    End Sub
+
+    Protected Overrides Sub OnResize(ByVal e As System.EventArgs)
+        MyBase.OnResize(e)
+        If ScreenIsVGA() Then
+            ' Height is held to the skin's source height, whatever size was asked for.
+            Height = 50
+        Else
+            Height = 25
+        End If
+        ' The old buffer and its Graphics are released before being rebuilt at the new size.
+        If Bbuff IsNot Nothing Then
+            Bbuff.Dispose()
+        End If
+        If Buff IsNot Nothing Then
+            Buff.Dispose()
+        End If
+        Buff = New Bitmap(Width, Height)
+        Bbuff = Drawing.Graphics.FromImage(Buff)
+    End Sub
+
+    Protected Overrides Sub OnGotFocus(ByVal e As System.EventArgs)
+        MyBase.OnGotFocus(e)
+        m_Show = True
+        Cursor.Enabled = True
+        Invalidate()
+    End Sub
+
+    Protected Overrides Sub OnMouseMove(ByVal e As System.Windows.Forms.MouseEventArgs)
+        MyBase.OnMouseMove(e)
+    End Sub
+
+    Protected Overrides Sub OnLostFocus(ByVal e As System.EventArgs)
+        MyBase.OnLostFocus(e)
+        m_Show = False
+        Cursor.Enabled = False
+        Invalidate()
+    End Sub
+
+End Class
