@@ -17,7 +17,7 @@ Imports System.Drawing
     ''' Off-screen frame. Background, selection, text and cursor are drawn here first, then copied
     ''' to the screen in one call. OnResize replaces it at the real size.
     ''' </summary>
-    Dim Buff As New Bitmap(Width, Height)
+    Dim Buff As New Bitmap(1, 1)
     Dim Bbuff As Graphics
 
     ''' <summary>
@@ -30,6 +30,7 @@ Imports System.Drawing
         MyBase.New()
         Cursor.Interval = 500
         Bbuff = Drawing.Graphics.FromImage(Buff)
+        InitializeComponent()
     End Sub
 
 
@@ -142,7 +143,7 @@ Imports System.Drawing
 
 
     End Sub
-    Private T As String
+    Private T As String = ""
     Public Overrides Property Text() As String
         Get
             Return T

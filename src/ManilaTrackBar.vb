@@ -14,7 +14,27 @@ Partial Public Class ManilaTrackBar
     Dim BallPosition As Integer = 0
     Dim _ispressed As Boolean = False
     Dim XWhenPress As Integer
-    Dim BallSize As Size
+    Dim BallSize As New Size(19, 18)
+
+    Sub New()
+        MyBase.New()
+        InitializeComponent()
+    End Sub
+
+    ''' <summary>
+    ''' Rebuilds the off-screen buffer at the new size, releasing the old one first.
+    ''' </summary>
+    Protected Overrides Sub OnResize(ByVal e As System.EventArgs)
+        MyBase.OnResize(e)
+        If BBGraphic IsNot Nothing Then
+            BBGraphic.Dispose()
+        End If
+        If BBuff IsNot Nothing Then
+            BBuff.Dispose()
+        End If
+        BBuff = New Bitmap(Width, Height)
+        BBGraphic = Graphics.FromImage(BBuff)
+    End Sub
     ''' <summary>
     ''' Left empty so background painting does not draw over the control; all drawing happens in
     ''' OnPaint.
