@@ -158,8 +158,8 @@ Imports System.Drawing
     End Property
 
     ''' <summary>
-    ''' Converts an x coordinate to a character index. Anything at or left of x 10 gives 0. Past the
-    ''' last character it gives T.Length - 1 + Override.
+    ''' Converts an x coordinate to a character index. Anything at or left of x 10, or inside the
+    ''' first character, gives 0. Past the last character it gives T.Length - 1 + Override.
     ''' </summary>
     Public Function GetIndexByPoint(ByVal XCoord As Integer, ByVal G As Graphics) As Integer
         Dim I, X As Integer
@@ -170,7 +170,7 @@ Imports System.Drawing
             Y11 = 5
         End If
 
-        If XCoord <= 10 Then
+        If XCoord <= 10 OrElse (T <> "" AndAlso XCoord < Y11 + G.MeasureString(T.Substring(0, 1), Font).Width) Then
             Return 0
         Else
             I = 0
@@ -190,20 +190,20 @@ Imports System.Drawing
             Return T.Length - 1 + Override
         End If
     End Function
-    Dim SelStart As Integer = 0
+    Dim SelStart As Integer = -1
     ''' <summary>
     ''' Returns a pixel x for the cursor, not an index. When UpdateSelection is True, SelStart is
-    ''' also moved to the matching index. A hit before the first visible character gives the left
-    ''' inset.
+    ''' also moved to the matching index. A hit before or inside the first visible character gives
+    ''' the left inset and index -1.
     ''' </summary>
     Public Function GetCurrentPos(ByVal XCoord As Integer, ByVal G As Graphics, ByVal UpdateSelection As Boolean) As Integer
         Dim YD As Integer = 10
         If Not ScreenIsVGA() Then
             YD = 5
         End If
-        If XCoord <= YD Then
+        If XCoord <= YD OrElse T = "" OrElse XCoord < YD + G.MeasureString(T.Substring(Override, 1), Font).Width Then
             If UpdateSelection Then
-                SelStart = 0
+                SelStart = -1
             End If
             Return YD
         End If
@@ -223,7 +223,6 @@ Imports System.Drawing
         If UpdateSelection Then
             SelStart = T.Length - 1 + Override
         End If
-        ' The text needs at least one character here.
         Return YD + G.MeasureString(T(T.Length - 1), Font).Width
     End Function
 
@@ -270,14 +269,21 @@ Imports System.Drawing
     Public Sub Copy()
         If SelectStart <> SelectEnd Then
 
-            Clipboard.SetDataObject(T)
+            Clipboard.SetDataObject(T.Substring(SelectStart + 1, SelectEnd - SelectStart))
         End If
     End Sub
     Public Sub Delete()
         If SelectStart <> SelectEnd Then
             ' Removes the characters after SelectStart up to and including SelectEnd. For example,
-            ' 2 and 5 remove indices 3, 4 and 5.
+            ' 2 and 5 remove indices 3, 4 and 5. The selection is then cleared and the cursor put
+            ' where the removed text began.
             T = T.Remove(SelectStart + 1, SelectEnd - SelectStart)
+            Dim Yx As New Bitmap(1, 1)
+            Dim Gh As Graphics = Drawing.Graphics.FromImage(Yx)
+            SetCurrentPos(SelectStart, Gh)
+            Gh.Dispose()
+            SelectStart = 0
+            SelectEnd = 0
         End If
         Invalidate()
     End Sub
@@ -303,6 +309,11 @@ Imports System.Drawing
     ''' </summary>
     Private SelectStart As Integer = 0
     Private SelectEnd As Integer = 0
+
+    Protected Overrides Sub OnMouseDown(ByVal e As System.Windows.Forms.MouseEventArgs)
+        MyBase.OnMouseDown(e)
+        whendown = e.Location
+    End Sub
 
     Protected Overrides Sub OnMouseUp(ByVal e As System.Windows.Forms.MouseEventArgs)
         MyBase.OnMouseUp(e)
@@ -340,16 +351,27 @@ Imports System.Drawing
     ''' </summary>
     Dim doing As Integer = -1
 
+    ''' <summary>
+    ''' Left and Right, with or without Shift, move the cursor here instead of the focus.
+    ''' </summary>
+    Protected Overrides Function IsInputKey(ByVal keyData As System.Windows.Forms.Keys) As Boolean
+        Select Case keyData
+            Case Keys.Left, Keys.Right, Keys.Left Or Keys.Shift, Keys.Right Or Keys.Shift
+                Return True
+        End Select
+        Return MyBase.IsInputKey(keyData)
+    End Function
+
     Protected Overrides Sub OnKeyUp(ByVal e As System.Windows.Forms.KeyEventArgs)
         MyBase.OnKeyUp(e)
         Dim Yx As New Bitmap(1, 1)
         Dim Gh As Graphics = Drawing.Graphics.FromImage(Yx)
         If e.Shift = False Then
             If e.KeyData = Keys.Left Then
-                If SelStart <> 0 Then
+                If SelStart <> -1 Then
                     SetCurrentPos(SelStart - 1, Gh)
                 Else
-                    SetCurrentPos(0, Gh)
+                    SetCurrentPos(-1, Gh)
                 End If
                 SelectStart = 0
                 SelectEnd = 0

@@ -53,4 +53,36 @@ Public Class TestTextBox
         F.Controls.Add(Me)
         F.Show()
     End Sub
+
+    Public Sub Type(ByVal Keys As String)
+        For Each C As Char In Keys
+            OnKeyPress(New KeyPressEventArgs(C))
+        Next
+    End Sub
+
+    Public Sub Press(ByVal Key As Keys)
+        OnKeyUp(New KeyEventArgs(Key))
+    End Sub
+
+    Public Function Claims(ByVal Key As Keys) As Boolean
+        Return IsInputKey(Key)
+    End Function
+
+    Public Sub Drag(ByVal FromX As Integer, ByVal ToX As Integer)
+        OnMouseDown(New MouseEventArgs(MouseButtons.Left, 1, FromX, 25, 0))
+        OnMouseUp(New MouseEventArgs(MouseButtons.Left, 1, ToX, 25, 0))
+    End Sub
+
+    Public Sub Tap(ByVal X As Integer)
+        Drag(X, X)
+    End Sub
+
+    ''' <summary>
+    ''' The middle of the character at Index, from the box's own measure of its right edge.
+    ''' </summary>
+    Public Function Inside(ByVal Index As Integer) As Integer
+        Using B As New Bitmap(1, 1), G As Graphics = Graphics.FromImage(B)
+            Return (GetPointByIndex(Index - 1, G) + GetPointByIndex(Index, G)) \ 2
+        End Using
+    End Function
 End Class

@@ -44,4 +44,95 @@ Public Class TextBoxTests
         Assert.Equal("abc", B.Text)
     End Sub
 
+    <Fact>
+    Public Sub TypingAndBackspace()
+        Dim B As New TestTextBox
+        B.Type("ab" & vbBack)
+        Assert.Equal("a", B.Text)
+    End Sub
+
+    <Fact>
+    Public Sub TapPlacesTheCursorWithoutSelecting()
+        Dim B As New TestTextBox
+        B.Text = "hello"
+        B.Tap(B.Inside(0))
+        B.Type("X")
+        Assert.Equal("Xhello", B.Text)
+        B.Tap(185)
+        B.Type("!")
+        Assert.Equal("Xhello!", B.Text)
+    End Sub
+
+    <Fact>
+    Public Sub LeftAndRightMoveTheInsertionPoint()
+        Dim B As New TestTextBox
+        For Each K As Keys In {Keys.Left, Keys.Right, Keys.Left Or Keys.Shift, Keys.Right Or Keys.Shift}
+            Assert.True(B.Claims(K))
+        Next
+        B.Type("abc")
+        B.Press(Keys.Left)
+        B.Press(Keys.Left)
+        B.Type("X")
+        B.Press(Keys.Right)
+        B.Type("Y")
+        Assert.Equal("aXbYc", B.Text)
+    End Sub
+
+    <Fact>
+    Public Sub ShiftLeftSelectsAndDeleteRemovesTheSelection()
+        Dim B As New TestTextBox
+        B.Type("hello")
+        B.Press(Keys.Left)
+        B.Press(Keys.Left Or Keys.Shift)
+        B.Press(Keys.Left Or Keys.Shift)
+        B.Delete()
+        Assert.Equal("heo", B.Text)
+        B.Type("p")
+        Assert.Equal("hepo", B.Text)
+    End Sub
+
+    <Fact>
+    Public Sub DragSelectsAndCopyPasteGivesTheSelectedText()
+        Dim B As New TestTextBox
+        B.Text = "hello"
+        B.Drag(B.Inside(0), 185)
+        B.Copy()
+        B.Tap(185)
+        B.Paste()
+        Assert.Equal("helloello", B.Text)
+    End Sub
+
+    <Fact>
+    Public Sub CutThenTyping()
+        Dim B As New TestTextBox
+        B.Text = "hello"
+        B.Drag(185, B.Inside(0))
+        B.Cut()
+        B.Type("i")
+        Assert.Equal("hi", B.Text)
+        Assert.Equal("ello", Clipboard.GetText())
+    End Sub
+
+    <Fact>
+    Public Sub BackspaceAndTapInAnEmptyBoxDoNothing()
+        Dim B As New TestTextBox
+        B.Type(vbBack)
+        B.Tap(100)
+        B.Press(Keys.Left)
+        Assert.Equal("", B.Text)
+        B.Type("a")
+        Assert.Equal("a", B.Text)
+    End Sub
+
+    <Fact>
+    Public Sub LeftAtTheStartStaysThere()
+        Dim B As New TestTextBox
+        B.Type("ab")
+        B.Press(Keys.Left)
+        B.Press(Keys.Left)
+        B.Press(Keys.Left)
+        B.Type("X")
+        Assert.Equal("Xab", B.Text)
+    End Sub
+
 End Class
