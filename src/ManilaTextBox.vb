@@ -158,8 +158,9 @@ Imports System.Drawing
     End Property
 
     ''' <summary>
-    ''' Converts an x coordinate to a character index. Anything at or left of x 10, or inside the
-    ''' first character, gives 0. Past the last character it gives T.Length - 1 + Override.
+    ''' Converts an x coordinate to the index of the character before the one under it. Anything at
+    ''' or left of x 10, or inside the first visible character, gives Override - 1. Past the last
+    ''' character it gives T.Length - 1.
     ''' </summary>
     Public Function GetIndexByPoint(ByVal XCoord As Integer, ByVal G As Graphics) As Integer
         Dim I, X As Integer
@@ -170,16 +171,16 @@ Imports System.Drawing
             Y11 = 5
         End If
 
-        If XCoord <= 10 OrElse (T <> "" AndAlso XCoord < Y11 + G.MeasureString(T.Substring(0, 1), Font).Width) Then
-            Return 0
+        If XCoord <= 10 OrElse (T <> "" AndAlso XCoord < Y11 + G.MeasureString(T.Substring(Override, 1), Font).Width) Then
+            Return Override - 1
         Else
-            I = 0
+            I = Override
             For X = I To T.Length - 2
                 X1 = G.MeasureString(T.Substring(X, 1), Font).Width
                 X2 = G.MeasureString(T.Substring(X + 1, 1), Font).Width
                 If XCoord >= Y11 + X1 And XCoord <= Y11 + X2 + X1 Then
                     If X > 0 Then
-                        Return X - 1
+                        Return X
                     Else
                         Return 0
                     End If
@@ -187,14 +188,14 @@ Imports System.Drawing
                     Y11 += X1
                 End If
             Next X
-            Return T.Length - 1 + Override
+            Return T.Length - 1
         End If
     End Function
     Dim SelStart As Integer = -1
     ''' <summary>
     ''' Returns a pixel x for the cursor, not an index. When UpdateSelection is True, SelStart is
-    ''' also moved to the matching index. A hit before or inside the first visible character gives
-    ''' the left inset and index -1.
+    ''' also moved to the matching index, that of the character before the hit one. A hit before or
+    ''' inside the first visible character gives the left inset and index Override - 1.
     ''' </summary>
     Public Function GetCurrentPos(ByVal XCoord As Integer, ByVal G As Graphics, ByVal UpdateSelection As Boolean) As Integer
         Dim YD As Integer = 10
@@ -203,7 +204,7 @@ Imports System.Drawing
         End If
         If XCoord <= YD OrElse T = "" OrElse XCoord < YD + G.MeasureString(T.Substring(Override, 1), Font).Width Then
             If UpdateSelection Then
-                SelStart = -1
+                SelStart = Override - 1
             End If
             Return YD
         End If
@@ -213,15 +214,15 @@ Imports System.Drawing
             X2 = G.MeasureString(T.Substring(X + 1, 1), Font).Width
             If XCoord >= YD + X1 And XCoord <= YD + X2 + X1 Then
                 If UpdateSelection Then
-                    SelStart = X - 1 + Override
+                    SelStart = X
                 End If
-                Return YD
+                Return YD + X1
             Else
                 YD += X1
             End If
         Next X
         If UpdateSelection Then
-            SelStart = T.Length - 1 + Override
+            SelStart = T.Length - 1
         End If
         Return YD + G.MeasureString(T(T.Length - 1), Font).Width
     End Function
@@ -282,8 +283,10 @@ Imports System.Drawing
             Dim Gh As Graphics = Drawing.Graphics.FromImage(Yx)
             SetCurrentPos(SelectStart, Gh)
             Gh.Dispose()
+            Yx.Dispose()
             SelectStart = 0
             SelectEnd = 0
+            doing = -1
         End If
         Invalidate()
     End Sub
@@ -342,6 +345,7 @@ Imports System.Drawing
             SetCurrentPos(SelectEnd, Gh)
         End If
         Gh.Dispose()
+        Yx.Dispose()
         Invalidate()
     End Sub
 
@@ -386,38 +390,51 @@ Imports System.Drawing
             doing = -1
         ElseIf e.KeyData = Keys.Left + Keys.Shift Then
             If doing <> 1 Then
-                If SelectStart = 0 And SelectEnd = 0 Then
-                    SelectStart = SelStart - 1
-                Else
-                    SelectStart = SelectStart - 1
+                If SelStart <> -1 And SelectStart <> -1 Then
+                    If SelectStart = 0 And SelectEnd = 0 Then
+                        SelectStart = SelStart - 1
+                    Else
+                        SelectStart = SelectStart - 1
+                    End If
+                    If SelectEnd = 0 Then
+                        SelectEnd = SelStart
+                    End If
+                    doing = 0
                 End If
-                If SelectEnd = 0 Then
-                    SelectEnd = SelStart
-                End If
-                doing = 0
             Else
                 SelectEnd = SelectEnd - 1
-                SetCurrentPos(SelStart + 1, Gh)
+                SetCurrentPos(SelStart - 1, Gh)
+                If SelectEnd = SelectStart Then
+                    SelectStart = 0
+                    SelectEnd = 0
+                    doing = -1
+                End If
             End If
         ElseIf e.KeyData = Keys.Right + Keys.Shift Then
             If doing <> 0 Then
                 If SelStart <> T.Length - 1 Then
-                    If SelectStart = 0 Then
+                    If SelectStart = 0 And SelectEnd = 0 Then
                         SelectStart = SelStart
                     End If
-                    If SelectEnd = 0 Then
+                    If SelectEnd = 0 And SelectStart = SelStart Then
                         SelectEnd = SelectStart
                     End If
                     SelectEnd = SelectEnd + 1
                     SetCurrentPos(SelStart + 1, Gh)
+                    doing = 1
                 End If
-                doing = 1
             Else
                 SelectStart = SelectStart + 1
+                If SelectStart = SelectEnd Then
+                    SelectStart = 0
+                    SelectEnd = 0
+                    doing = -1
+                End If
             End If
         End If
         Invalidate()
         Gh.Dispose()
+        Yx.Dispose()
     End Sub
 
     Protected Overrides Sub OnKeyPress(ByVal e As System.Windows.Forms.KeyPressEventArgs)
@@ -444,6 +461,7 @@ Imports System.Drawing
                 T = T.Remove(Si + 1, Se - Si)
                 SelectStart = 0
                 SelectEnd = 0
+                doing = -1
                 If SelStart > Si Then
                     ' Works out to Si. The cursor moves back only if it was after the removed
                     ' range.
@@ -454,11 +472,12 @@ Imports System.Drawing
                 SetCurrentPos(SelStart - 1, Gh)
             End If
             Gh.Dispose()
+            Yx.Dispose()
         ElseIf e.KeyChar = vbCr Then
             Return
         ElseIf e.KeyChar = vbTab Then
             ' Tab moves focus forward to the next control, wrapping at the end.
-            MyBase.SelectNextControl(Me, True, False, False, True)
+            Parent.SelectNextControl(Me, True, False, False, True)
         Else
             Dim Yx As New Bitmap(1, 1)
             Dim Gh As Graphics = Drawing.Graphics.FromImage(Yx)
@@ -468,15 +487,14 @@ Imports System.Drawing
                 Si = SelectStart
                 Se = SelectEnd
                 T = T.Remove(Si + 1, Se - Si)
-                Done = True
                 SelectStart = 0
                 SelectEnd = 0
+                doing = -1
                 If SelStart > Si Then
-                    SetCurrentPos(SelStart - (SelStart - Si) + 1, Gh)
+                    SetCurrentPos(SelStart - (SelStart - Si), Gh)
                 End If
             End If
-            ' Inserts after SelStart, or appends at the last index. The cursor advances one place
-            ' unless a selection was just replaced.
+            ' Inserts after SelStart, or appends at the last index. The cursor advances one place.
             If SelStart <> T.Length - 1 Then
                 If SelStart + 1 <= T.Length - 1 Then
                     T = T.Insert(SelStart + 1, e.KeyChar)
@@ -498,6 +516,7 @@ Imports System.Drawing
                 End If
             End If
             Gh.Dispose()
+            Yx.Dispose()
         End If
         Invalidate()
 

@@ -67,10 +67,10 @@ Partial Public Class ManilaTrackBar
                 Return
             End If
             _val = Val
-            ' Maps the value onto the travel left for the ball. For example, Width 200 with a 19
-            ' px ball gives 180 px, so value 50 of 0..100 lands at 90. Maximum must differ from
-            ' Minimum.
-            BallPosition = (Width - BallSize.Width - 1) * _val / (_max - _min)
+            ' Maps the value, counted from Minimum, onto the travel left for the ball. For example,
+            ' Width 200 with a 19 px ball gives 180 px, so value 50 of 0..100 lands at 90. Maximum
+            ' must differ from Minimum.
+            BallPosition = (Width - BallSize.Width - 1) * (_val - _min) / (_max - _min)
             Invalidate()
         End Set
     End Property
@@ -88,18 +88,20 @@ Partial Public Class ManilaTrackBar
         BBGraphic.DrawImage(My.Resources.ImagesTrackBar.trackbar_emptyvga, ClientRectangle, 0, 0, 324, 18, GraphicsUnit.Pixel, ImAtt)
         BBGraphic.DrawImage(My.Resources.ImagesTrackBar.Trackbar_fullvga, New Rectangle(0, 0, BallPosition, Height), 0, 0, 500, 18, GraphicsUnit.Pixel, ImAtt)
         BBGraphic.DrawImage(My.Resources.ImagesTrackBar.pallaverde, New Rectangle(BallPosition, 0, BallSize.Width, BallSize.Height), 0, 0, 19, 18, GraphicsUnit.Pixel, ImAtt)
+        ImAtt.Dispose()
 
         e.Graphics.DrawImage(BBuff, 0, 0)
     End Sub
 
     Protected Overrides Sub OnMouseDown(ByVal e As System.Windows.Forms.MouseEventArgs)
         MyBase.OnMouseDown(e)
-        ' Grab area is the 19x18 ball at its current position.
+        ' Grab area is the 19x18 ball at its current position. XWhenPress keeps where on the ball
+        ' it was taken, so a drag keeps that point under the pointer.
         Dim R As New Rectangle(BallPosition, 0, 19, 18)
 
         If R.Contains(e.X, e.Y) Then
             _ispressed = True
-            XWhenPress = e.X
+            XWhenPress = e.X - BallPosition
         End If
     End Sub
 
@@ -113,13 +115,13 @@ Partial Public Class ManilaTrackBar
         End If
 
         If e.X >= 0 Then
-            If e.X + (BallSize.Width - 1) <= Width Then
+            If e.X + (BallSize.Width + 1) <= Width Then
 
                 BallPosition = e.X
                 Invalidate()
-                ' Inverse of the Value mapping. x 90 of 180 px gives 0.5 * 100 = 50. Converting
-                ' the Double to Integer rounds.
-                _val = BallPosition / (Width - BallSize.Width - 1) * (_max - _min)
+                ' Inverse of the Value mapping. x 90 of 180 px gives Minimum + 0.5 * 100, 50 for
+                ' 0..100. Converting the Double to Integer rounds.
+                _val = BallPosition / (Width - BallSize.Width - 1) * (_max - _min) + _min
                 RaiseEvent ValueChanged(Me, _val)
             End If
         End If
@@ -133,16 +135,16 @@ Partial Public Class ManilaTrackBar
             Return
         End If
 
-        Dim XP As Integer = e.X
+        Dim XP As Integer = e.X - XWhenPress
         If BallPosition = XP Then
             Return
         End If
         ' The ball stays put outside the track, but the repaint and event still happen.
-        If e.X >= 0 And XP + (BallSize.Width - 1) <= Width Then
+        If XP >= 0 And XP + (BallSize.Width + 1) <= Width Then
             BallPosition = XP
         End If
         Invalidate()
-        _val = BallPosition / (Width - BallSize.Width - 1) * (_max - _min)
+        _val = BallPosition / (Width - BallSize.Width - 1) * (_max - _min) + _min
         RaiseEvent ValueChanged(Me, _val)
 
 

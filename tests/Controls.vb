@@ -60,8 +60,10 @@ Public Class TestTextBox
         Next
     End Sub
 
-    Public Sub Press(ByVal Key As Keys)
-        OnKeyUp(New KeyEventArgs(Key))
+    Public Sub Press(ByVal ParamArray Keys As Keys())
+        For Each K As Keys In Keys
+            OnKeyUp(New KeyEventArgs(K))
+        Next
     End Sub
 
     Public Function Claims(ByVal Key As Keys) As Boolean
