@@ -12,7 +12,7 @@ Imports System.Drawing
     ''' Each tick flips m_Show, so with 500 ms the cursor shows for half a second and hides for half
     ''' a second. The timer runs only while the control has focus.
     ''' </summary>
-    WithEvents Cursor As New Timer
+    WithEvents BlinkTimer As New Timer
     ''' <summary>
     ''' Off-screen frame. Background, selection, text and cursor are drawn here first, then copied
     ''' to the screen in one call. OnResize replaces it at the real size.
@@ -28,13 +28,13 @@ Imports System.Drawing
 
     Sub New()
         MyBase.New()
-        Cursor.Interval = 500
+        BlinkTimer.Interval = 500
         Bbuff = Drawing.Graphics.FromImage(Buff)
         InitializeComponent()
     End Sub
 
 
-    Public Sub Blind() Handles Cursor.Tick
+    Public Sub Blind() Handles BlinkTimer.Tick
         m_Show = Not m_Show
         Invalidate()
     End Sub
@@ -124,7 +124,7 @@ Imports System.Drawing
 
         ' The cursor is drawn only in the "on" half of the blink and only while focused. Past the
         ' right inset it is pinned just inside the border.
-        If m_Show And Cursor.Enabled Then
+        If m_Show And BlinkTimer.Enabled Then
             If ScreenIsVGA() Then
                 If cursorpos <= Width - 10 Then
                     Bbuff.DrawLine(New Pen(Color.Black), cursorpos, 10, cursorpos, Height - 10)
@@ -191,9 +191,9 @@ Imports System.Drawing
             Return T.Length - 1
         End If
     End Function
-    Dim SelStart As Integer = -1
+    Dim CursorIndex As Integer = -1
     ''' <summary>
-    ''' Returns a pixel x for the cursor, not an index. When UpdateSelection is True, SelStart is
+    ''' Returns a pixel x for the cursor, not an index. When UpdateSelection is True, CursorIndex is
     ''' also moved to the matching index, that of the character before the hit one. A hit before or
     ''' inside the first visible character gives the left inset and index Override - 1.
     ''' </summary>
@@ -204,7 +204,7 @@ Imports System.Drawing
         End If
         If XCoord <= YD OrElse T = "" OrElse XCoord < YD + G.MeasureString(T.Substring(Override, 1), Font).Width Then
             If UpdateSelection Then
-                SelStart = Override - 1
+                CursorIndex = Override - 1
             End If
             Return YD
         End If
@@ -214,7 +214,7 @@ Imports System.Drawing
             X2 = G.MeasureString(T.Substring(X + 1, 1), Font).Width
             If XCoord >= YD + X1 And XCoord <= YD + X2 + X1 Then
                 If UpdateSelection Then
-                    SelStart = X
+                    CursorIndex = X
                 End If
                 Return YD + X1
             Else
@@ -222,18 +222,18 @@ Imports System.Drawing
             End If
         Next X
         If UpdateSelection Then
-            SelStart = T.Length - 1
+            CursorIndex = T.Length - 1
         End If
         Return YD + G.MeasureString(T(T.Length - 1), Font).Width
     End Function
 
 
     ''' <summary>
-    ''' SelStart (index) and cursorpos (pixel x) must always change together. This is the single
+    ''' CursorIndex (index) and cursorpos (pixel x) must always change together. This is the single
     ''' place that sets both.
     ''' </summary>
     Public Sub SetCurrentPos(ByVal NumChar As Integer, ByVal G As Graphics)
-        SelStart = NumChar
+        CursorIndex = NumChar
         cursorpos = GetPointByIndex(NumChar, G)
 
     End Sub
@@ -264,7 +264,7 @@ Imports System.Drawing
         Return YD
     End Function
 
-    Dim cursorpos As Object = 0
+    Dim cursorpos As Integer = 0
 
     Dim whendown As New Point()
     Public Sub Copy()
@@ -372,16 +372,16 @@ Imports System.Drawing
         Dim Gh As Graphics = Drawing.Graphics.FromImage(Yx)
         If e.Shift = False Then
             If e.KeyData = Keys.Left Then
-                If SelStart <> -1 Then
-                    SetCurrentPos(SelStart - 1, Gh)
+                If CursorIndex <> -1 Then
+                    SetCurrentPos(CursorIndex - 1, Gh)
                 Else
                     SetCurrentPos(-1, Gh)
                 End If
                 SelectStart = 0
                 SelectEnd = 0
             ElseIf e.KeyData = Keys.Right Then
-                If SelStart <> T.Length - 1 Then
-                    SetCurrentPos(SelStart + 1, Gh)
+                If CursorIndex <> T.Length - 1 Then
+                    SetCurrentPos(CursorIndex + 1, Gh)
                 End If
                 SelectStart = 0
                 SelectEnd = 0
@@ -390,20 +390,20 @@ Imports System.Drawing
             doing = -1
         ElseIf e.KeyData = Keys.Left + Keys.Shift Then
             If doing <> 1 Then
-                If SelStart <> -1 And SelectStart <> -1 Then
+                If CursorIndex <> -1 And SelectStart <> -1 Then
                     If SelectStart = 0 And SelectEnd = 0 Then
-                        SelectStart = SelStart - 1
+                        SelectStart = CursorIndex - 1
                     Else
                         SelectStart = SelectStart - 1
                     End If
                     If SelectEnd = 0 Then
-                        SelectEnd = SelStart
+                        SelectEnd = CursorIndex
                     End If
                     doing = 0
                 End If
             Else
                 SelectEnd = SelectEnd - 1
-                SetCurrentPos(SelStart - 1, Gh)
+                SetCurrentPos(CursorIndex - 1, Gh)
                 If SelectEnd = SelectStart Then
                     SelectStart = 0
                     SelectEnd = 0
@@ -412,15 +412,15 @@ Imports System.Drawing
             End If
         ElseIf e.KeyData = Keys.Right + Keys.Shift Then
             If doing <> 0 Then
-                If SelStart <> T.Length - 1 Then
+                If CursorIndex <> T.Length - 1 Then
                     If SelectStart = 0 And SelectEnd = 0 Then
-                        SelectStart = SelStart
+                        SelectStart = CursorIndex
                     End If
-                    If SelectEnd = 0 And SelectStart = SelStart Then
+                    If SelectEnd = 0 And SelectStart = CursorIndex Then
                         SelectEnd = SelectStart
                     End If
                     SelectEnd = SelectEnd + 1
-                    SetCurrentPos(SelStart + 1, Gh)
+                    SetCurrentPos(CursorIndex + 1, Gh)
                     doing = 1
                 End If
             Else
@@ -462,14 +462,14 @@ Imports System.Drawing
                 SelectStart = 0
                 SelectEnd = 0
                 doing = -1
-                If SelStart > Si Then
+                If CursorIndex > Si Then
                     ' Works out to Si. The cursor moves back only if it was after the removed
                     ' range.
-                    SetCurrentPos(SelStart - (SelStart - Si), Gh)
+                    SetCurrentPos(CursorIndex - (CursorIndex - Si), Gh)
                 End If
             Else
-                T = T.Remove(SelStart, 1)
-                SetCurrentPos(SelStart - 1, Gh)
+                T = T.Remove(CursorIndex, 1)
+                SetCurrentPos(CursorIndex - 1, Gh)
             End If
             Gh.Dispose()
             Yx.Dispose()
@@ -490,29 +490,29 @@ Imports System.Drawing
                 SelectStart = 0
                 SelectEnd = 0
                 doing = -1
-                If SelStart > Si Then
-                    SetCurrentPos(SelStart - (SelStart - Si), Gh)
+                If CursorIndex > Si Then
+                    SetCurrentPos(CursorIndex - (CursorIndex - Si), Gh)
                 End If
             End If
-            ' Inserts after SelStart, or appends at the last index. The cursor advances one place.
-            If SelStart <> T.Length - 1 Then
-                If SelStart + 1 <= T.Length - 1 Then
-                    T = T.Insert(SelStart + 1, e.KeyChar)
+            ' Inserts after CursorIndex, or appends at the last index. The cursor advances one place.
+            If CursorIndex <> T.Length - 1 Then
+                If CursorIndex + 1 <= T.Length - 1 Then
+                    T = T.Insert(CursorIndex + 1, e.KeyChar)
 
                 Else
                     T += e.KeyChar
                 End If
                 If Done = False Then
-                    SetCurrentPos(SelStart + 1, Gh)
+                    SetCurrentPos(CursorIndex + 1, Gh)
                 Else
-                    SetCurrentPos(SelStart, Gh)
+                    SetCurrentPos(CursorIndex, Gh)
                 End If
             Else
                 T += e.KeyChar
                 If Done = False Then
-                    SetCurrentPos(SelStart + 1, Gh)
+                    SetCurrentPos(CursorIndex + 1, Gh)
                 Else
-                    SetCurrentPos(SelStart, Gh)
+                    SetCurrentPos(CursorIndex, Gh)
                 End If
             End If
             Gh.Dispose()
@@ -544,7 +544,7 @@ Imports System.Drawing
     Protected Overrides Sub OnGotFocus(ByVal e As System.EventArgs)
         MyBase.OnGotFocus(e)
         m_Show = True
-        Cursor.Enabled = True
+        BlinkTimer.Enabled = True
         Invalidate()
     End Sub
 
@@ -555,7 +555,7 @@ Imports System.Drawing
     Protected Overrides Sub OnLostFocus(ByVal e As System.EventArgs)
         MyBase.OnLostFocus(e)
         m_Show = False
-        Cursor.Enabled = False
+        BlinkTimer.Enabled = False
         Invalidate()
     End Sub
 
