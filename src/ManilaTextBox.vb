@@ -18,18 +18,18 @@ Imports System.Drawing
     ''' to the screen in one call. OnResize replaces it at the real size.
     ''' </summary>
     Dim Buff As New Bitmap(1, 1)
-    Dim Bbuff As Graphics
+    Dim BuffGraphics As Graphics
 
     ''' <summary>
     ''' Index of the first visible character when the text is wider than the box. OnPaint sets it,
     ''' and the hit-testing functions read it, so their results depend on the last paint.
     ''' </summary>
-    Dim Override As Integer = 0
+    Dim FirstVisible As Integer = 0
 
     Sub New()
         MyBase.New()
         BlinkTimer.Interval = 500
-        Bbuff = Drawing.Graphics.FromImage(Buff)
+        BuffGraphics = Drawing.Graphics.FromImage(Buff)
         InitializeComponent()
     End Sub
 
@@ -51,16 +51,16 @@ Imports System.Drawing
     ''' </summary>
     Protected Overrides Sub OnPaintBackground(ByVal e As System.Windows.Forms.PaintEventArgs)
 
-        Bbuff.Clear(BackColor)
+        BuffGraphics.Clear(BackColor)
 
         Dim ImAtt As New Imaging.ImageAttributes
 
         ImAtt.SetColorKey(Color.Magenta, Color.Magenta)
 
         If ScreenIsVGA() Then
-            Bbuff.DrawImage(My.Resources.ImagesTextBox.TextBoxBack, ClientRectangle, 0, 0, 448, 50, GraphicsUnit.Pixel, ImAtt)
+            BuffGraphics.DrawImage(My.Resources.ImagesTextBox.TextBoxBack, ClientRectangle, 0, 0, 448, 50, GraphicsUnit.Pixel, ImAtt)
         Else
-            Bbuff.DrawImage(My.Resources.ImagesTextBox.TextBoxBack_q, ClientRectangle, 0, 0, 224, 25, GraphicsUnit.Pixel, ImAtt)
+            BuffGraphics.DrawImage(My.Resources.ImagesTextBox.TextBoxBack_q, ClientRectangle, 0, 0, 224, 25, GraphicsUnit.Pixel, ImAtt)
         End If
 
     End Sub
@@ -71,9 +71,9 @@ Imports System.Drawing
             ' Inset of 10 px (VGA) or 5 px (QVGA) on every side keeps text, selection and cursor
             ' off the skin border. For example, Width 200, Height 50 gives a clip from x 10 to
             ' 190, 30 px tall, the same height as the selection bar.
-            Bbuff.Clip = New Region(New Rectangle(10, 10, Width - 20, Height - 20))
+            BuffGraphics.Clip = New Region(New Rectangle(10, 10, Width - 20, Height - 20))
         Else
-            Bbuff.Clip = New Region(New Rectangle(5, 5, Width - 10, Height - 10))
+            BuffGraphics.Clip = New Region(New Rectangle(5, 5, Width - 10, Height - 10))
         End If
 
         'inserire il parametro con il testo da scrivire e rettangoli ..... 237 224 134
@@ -84,14 +84,14 @@ Imports System.Drawing
             D = GetPointByIndex(SelectStart, e.Graphics)
             B = GetPointByIndex(SelectEnd, e.Graphics)
             If ScreenIsVGA() Then
-                Bbuff.FillRectangle(New SolidBrush(System.Drawing.Color.Gray), D, 10, B - D, 30)
+                BuffGraphics.FillRectangle(New SolidBrush(System.Drawing.Color.Gray), D, 10, B - D, 30)
             Else
-                Bbuff.FillRectangle(New SolidBrush(System.Drawing.Color.Gray), D, 5, B - D, 15)
+                BuffGraphics.FillRectangle(New SolidBrush(System.Drawing.Color.Gray), D, 5, B - D, 15)
             End If
         End If
         Dim X As New SizeF
 
-        X = e.Graphics.MeasureString(T, Font)
+        X = e.Graphics.MeasureString(m_Text, Font)
         ' Text too wide: walk back from the last character, adding widths while the total stays
         ' under Width - 20, and show only that tail. For example, Width 200 with 25 characters of
         ' 10 px each: 17 fit (170 px), so J = 8 and drawing starts at index 8.
@@ -99,26 +99,26 @@ Imports System.Drawing
             Dim J As Integer = 0
             Dim D As Integer = 0
             Dim Y As Integer
-            For Y = T.Length - 1 To 0 Step -1
-                If D + e.Graphics.MeasureString(T.Substring(Y, 1), Font).Width < Width - 20 Then
-                    D += e.Graphics.MeasureString(T.Substring(Y, 1), Font).Width
+            For Y = m_Text.Length - 1 To 0 Step -1
+                If D + e.Graphics.MeasureString(m_Text.Substring(Y, 1), Font).Width < Width - 20 Then
+                    D += e.Graphics.MeasureString(m_Text.Substring(Y, 1), Font).Width
                     J = Y
                 Else
                     Exit For
                 End If
             Next
-            Override = J
+            FirstVisible = J
             If ScreenIsVGA() Then
-                Bbuff.DrawString(T.Substring(J), Font, New SolidBrush(ForeColor), 10, 10)
+                BuffGraphics.DrawString(m_Text.Substring(J), Font, New SolidBrush(ForeColor), 10, 10)
             Else
-                Bbuff.DrawString(T.Substring(J), Font, New SolidBrush(ForeColor), 5, 5)
+                BuffGraphics.DrawString(m_Text.Substring(J), Font, New SolidBrush(ForeColor), 5, 5)
             End If
         Else
-            Override = 0
+            FirstVisible = 0
             If ScreenIsVGA() Then
-                Bbuff.DrawString(T, Font, New SolidBrush(ForeColor), 10, 10)
+                BuffGraphics.DrawString(m_Text, Font, New SolidBrush(ForeColor), 10, 10)
             Else
-                Bbuff.DrawString(T, Font, New SolidBrush(ForeColor), 5, 5)
+                BuffGraphics.DrawString(m_Text, Font, New SolidBrush(ForeColor), 5, 5)
             End If
         End If
 
@@ -127,15 +127,15 @@ Imports System.Drawing
         If m_Show And BlinkTimer.Enabled Then
             If ScreenIsVGA() Then
                 If cursorpos <= Width - 10 Then
-                    Bbuff.DrawLine(New Pen(Color.Black), cursorpos, 10, cursorpos, Height - 10)
+                    BuffGraphics.DrawLine(New Pen(Color.Black), cursorpos, 10, cursorpos, Height - 10)
                 Else
-                    Bbuff.DrawLine(New Pen(Color.Black), Width - 11, 10, Width - 11, Height - 10)
+                    BuffGraphics.DrawLine(New Pen(Color.Black), Width - 11, 10, Width - 11, Height - 10)
                 End If
             Else
                 If cursorpos <= Width - 10 Then
-                    Bbuff.DrawLine(New Pen(Color.Black), cursorpos, 5, cursorpos, Height - 5)
+                    BuffGraphics.DrawLine(New Pen(Color.Black), cursorpos, 5, cursorpos, Height - 5)
                 Else
-                    Bbuff.DrawLine(New Pen(Color.Black), Width - 6, 5, Width - 6, Height - 5)
+                    BuffGraphics.DrawLine(New Pen(Color.Black), Width - 6, 5, Width - 6, Height - 5)
                 End If
             End If
         End If
@@ -143,15 +143,15 @@ Imports System.Drawing
 
 
     End Sub
-    Private T As String = ""
+    Private m_Text As String = ""
     Public Overrides Property Text() As String
         Get
-            Return T
+            Return m_Text
         End Get
         Set(ByVal Value As String)
             ' Repaints only on a real change. VB compares Nothing as an empty string here.
-            If T <> Value Then
-                T = Value
+            If m_Text <> Value Then
+                m_Text = Value
                 Invalidate()
             End If
         End Set
@@ -159,8 +159,8 @@ Imports System.Drawing
 
     ''' <summary>
     ''' Converts an x coordinate to the index of the character before the one under it. Anything at
-    ''' or left of x 10, or inside the first visible character, gives Override - 1. Past the last
-    ''' character it gives T.Length - 1.
+    ''' or left of x 10, or inside the first visible character, gives FirstVisible - 1. Past the last
+    ''' character it gives m_Text.Length - 1.
     ''' </summary>
     Public Function GetIndexByPoint(ByVal XCoord As Integer, ByVal G As Graphics) As Integer
         Dim I, X As Integer
@@ -171,13 +171,13 @@ Imports System.Drawing
             Y11 = 5
         End If
 
-        If XCoord <= 10 OrElse (T <> "" AndAlso XCoord < Y11 + G.MeasureString(T.Substring(Override, 1), Font).Width) Then
-            Return Override - 1
+        If XCoord <= 10 OrElse (m_Text <> "" AndAlso XCoord < Y11 + G.MeasureString(m_Text.Substring(FirstVisible, 1), Font).Width) Then
+            Return FirstVisible - 1
         Else
-            I = Override
-            For X = I To T.Length - 2
-                X1 = G.MeasureString(T.Substring(X, 1), Font).Width
-                X2 = G.MeasureString(T.Substring(X + 1, 1), Font).Width
+            I = FirstVisible
+            For X = I To m_Text.Length - 2
+                X1 = G.MeasureString(m_Text.Substring(X, 1), Font).Width
+                X2 = G.MeasureString(m_Text.Substring(X + 1, 1), Font).Width
                 If XCoord >= Y11 + X1 And XCoord <= Y11 + X2 + X1 Then
                     If X > 0 Then
                         Return X
@@ -188,30 +188,30 @@ Imports System.Drawing
                     Y11 += X1
                 End If
             Next X
-            Return T.Length - 1
+            Return m_Text.Length - 1
         End If
     End Function
     Dim CursorIndex As Integer = -1
     ''' <summary>
     ''' Returns a pixel x for the cursor, not an index. When UpdateSelection is True, CursorIndex is
     ''' also moved to the matching index, that of the character before the hit one. A hit before or
-    ''' inside the first visible character gives the left inset and index Override - 1.
+    ''' inside the first visible character gives the left inset and index FirstVisible - 1.
     ''' </summary>
     Public Function GetCurrentPos(ByVal XCoord As Integer, ByVal G As Graphics, ByVal UpdateSelection As Boolean) As Integer
         Dim YD As Integer = 10
         If Not ScreenIsVGA() Then
             YD = 5
         End If
-        If XCoord <= YD OrElse T = "" OrElse XCoord < YD + G.MeasureString(T.Substring(Override, 1), Font).Width Then
+        If XCoord <= YD OrElse m_Text = "" OrElse XCoord < YD + G.MeasureString(m_Text.Substring(FirstVisible, 1), Font).Width Then
             If UpdateSelection Then
-                CursorIndex = Override - 1
+                CursorIndex = FirstVisible - 1
             End If
             Return YD
         End If
         Dim X, X1, X2 As Integer
-        For X = 0 + Override To T.Length - 2
-            X1 = G.MeasureString(T.Substring(X, 1), Font).Width
-            X2 = G.MeasureString(T.Substring(X + 1, 1), Font).Width
+        For X = 0 + FirstVisible To m_Text.Length - 2
+            X1 = G.MeasureString(m_Text.Substring(X, 1), Font).Width
+            X2 = G.MeasureString(m_Text.Substring(X + 1, 1), Font).Width
             If XCoord >= YD + X1 And XCoord <= YD + X2 + X1 Then
                 If UpdateSelection Then
                     CursorIndex = X
@@ -222,9 +222,9 @@ Imports System.Drawing
             End If
         Next X
         If UpdateSelection Then
-            CursorIndex = T.Length - 1
+            CursorIndex = m_Text.Length - 1
         End If
-        Return YD + G.MeasureString(T(T.Length - 1), Font).Width
+        Return YD + G.MeasureString(m_Text(m_Text.Length - 1), Font).Width
     End Function
 
 
@@ -239,8 +239,8 @@ Imports System.Drawing
     End Sub
 
     ''' <summary>
-    ''' Sums widths from Override through NumChar inclusive, so the result is the right edge of that
-    ''' character. For example, in VGA with Override 0 and 8 px characters, NumChar 2 gives 10 + 24
+    ''' Sums widths from FirstVisible through NumChar inclusive, so the result is the right edge of that
+    ''' character. For example, in VGA with FirstVisible 0 and 8 px characters, NumChar 2 gives 10 + 24
     ''' = 34. An index past the end stops at the end of the text.
     ''' </summary>
     Public Function GetPointByIndex(ByVal NumChar As Integer, ByVal G As Graphics) As Integer
@@ -248,17 +248,17 @@ Imports System.Drawing
         If Not ScreenIsVGA() Then
             YD = 5
         End If
-        If T = "" Then
+        If m_Text = "" Then
             Return YD
         End If
         Dim X As Integer
-        If NumChar <= T.Length - 1 Then
-            For X = 0 + Override To NumChar
-                YD += G.MeasureString(T.Substring(X, 1), Font).Width
+        If NumChar <= m_Text.Length - 1 Then
+            For X = 0 + FirstVisible To NumChar
+                YD += G.MeasureString(m_Text.Substring(X, 1), Font).Width
             Next X
         Else
-            For X = 0 + Override To T.Length - 1
-                YD += G.MeasureString(T.Substring(X, 1), Font).Width
+            For X = 0 + FirstVisible To m_Text.Length - 1
+                YD += G.MeasureString(m_Text.Substring(X, 1), Font).Width
             Next X
         End If
         Return YD
@@ -270,7 +270,7 @@ Imports System.Drawing
     Public Sub Copy()
         If SelectStart <> SelectEnd Then
 
-            Clipboard.SetDataObject(T.Substring(SelectStart + 1, SelectEnd - SelectStart))
+            Clipboard.SetDataObject(m_Text.Substring(SelectStart + 1, SelectEnd - SelectStart))
         End If
     End Sub
     Public Sub Delete()
@@ -278,7 +278,7 @@ Imports System.Drawing
             ' Removes the characters after SelectStart up to and including SelectEnd. For example,
             ' 2 and 5 remove indices 3, 4 and 5. The selection is then cleared and the cursor put
             ' where the removed text began.
-            T = T.Remove(SelectStart + 1, SelectEnd - SelectStart)
+            m_Text = m_Text.Remove(SelectStart + 1, SelectEnd - SelectStart)
             Dim Yx As New Bitmap(1, 1)
             Dim Gh As Graphics = Drawing.Graphics.FromImage(Yx)
             SetCurrentPos(SelectStart, Gh)
@@ -286,7 +286,7 @@ Imports System.Drawing
             Yx.Dispose()
             SelectStart = 0
             SelectEnd = 0
-            doing = -1
+            SelectDirection = -1
         End If
         Invalidate()
     End Sub
@@ -331,7 +331,7 @@ Imports System.Drawing
             cursorpos = GetCurrentPos(e.X, Gh, True)
             SelectStart = 0
             SelectEnd = 0
-            doing = -1
+            SelectDirection = -1
         Else
             If e.X < whendown.X Then
                 SelectStart = e.X
@@ -353,7 +353,7 @@ Imports System.Drawing
     ''' -1 means no Shift selection in progress, 0 means growing leftwards, 1 means growing
     ''' rightwards. The opposite Shift arrow then shrinks the selection from the other end.
     ''' </summary>
-    Dim doing As Integer = -1
+    Dim SelectDirection As Integer = -1
 
     ''' <summary>
     ''' Left and Right, with or without Shift, move the cursor here instead of the focus.
@@ -380,16 +380,16 @@ Imports System.Drawing
                 SelectStart = 0
                 SelectEnd = 0
             ElseIf e.KeyData = Keys.Right Then
-                If CursorIndex <> T.Length - 1 Then
+                If CursorIndex <> m_Text.Length - 1 Then
                     SetCurrentPos(CursorIndex + 1, Gh)
                 End If
                 SelectStart = 0
                 SelectEnd = 0
             End If
 
-            doing = -1
+            SelectDirection = -1
         ElseIf e.KeyData = Keys.Left + Keys.Shift Then
-            If doing <> 1 Then
+            If SelectDirection <> 1 Then
                 If CursorIndex <> -1 And SelectStart <> -1 Then
                     If SelectStart = 0 And SelectEnd = 0 Then
                         SelectStart = CursorIndex - 1
@@ -399,7 +399,7 @@ Imports System.Drawing
                     If SelectEnd = 0 Then
                         SelectEnd = CursorIndex
                     End If
-                    doing = 0
+                    SelectDirection = 0
                 End If
             Else
                 SelectEnd = SelectEnd - 1
@@ -407,12 +407,12 @@ Imports System.Drawing
                 If SelectEnd = SelectStart Then
                     SelectStart = 0
                     SelectEnd = 0
-                    doing = -1
+                    SelectDirection = -1
                 End If
             End If
         ElseIf e.KeyData = Keys.Right + Keys.Shift Then
-            If doing <> 0 Then
-                If CursorIndex <> T.Length - 1 Then
+            If SelectDirection <> 0 Then
+                If CursorIndex <> m_Text.Length - 1 Then
                     If SelectStart = 0 And SelectEnd = 0 Then
                         SelectStart = CursorIndex
                     End If
@@ -421,14 +421,14 @@ Imports System.Drawing
                     End If
                     SelectEnd = SelectEnd + 1
                     SetCurrentPos(CursorIndex + 1, Gh)
-                    doing = 1
+                    SelectDirection = 1
                 End If
             Else
                 SelectStart = SelectStart + 1
                 If SelectStart = SelectEnd Then
                     SelectStart = 0
                     SelectEnd = 0
-                    doing = -1
+                    SelectDirection = -1
                 End If
             End If
         End If
@@ -458,17 +458,17 @@ Imports System.Drawing
                 Dim Si, Se As Integer
                 Si = SelectStart
                 Se = SelectEnd
-                T = T.Remove(Si + 1, Se - Si)
+                m_Text = m_Text.Remove(Si + 1, Se - Si)
                 SelectStart = 0
                 SelectEnd = 0
-                doing = -1
+                SelectDirection = -1
                 If CursorIndex > Si Then
                     ' Works out to Si. The cursor moves back only if it was after the removed
                     ' range.
                     SetCurrentPos(CursorIndex - (CursorIndex - Si), Gh)
                 End If
             Else
-                T = T.Remove(CursorIndex, 1)
+                m_Text = m_Text.Remove(CursorIndex, 1)
                 SetCurrentPos(CursorIndex - 1, Gh)
             End If
             Gh.Dispose()
@@ -486,21 +486,21 @@ Imports System.Drawing
                 Dim Si, Se As Integer
                 Si = SelectStart
                 Se = SelectEnd
-                T = T.Remove(Si + 1, Se - Si)
+                m_Text = m_Text.Remove(Si + 1, Se - Si)
                 SelectStart = 0
                 SelectEnd = 0
-                doing = -1
+                SelectDirection = -1
                 If CursorIndex > Si Then
                     SetCurrentPos(CursorIndex - (CursorIndex - Si), Gh)
                 End If
             End If
             ' Inserts after CursorIndex, or appends at the last index. The cursor advances one place.
-            If CursorIndex <> T.Length - 1 Then
-                If CursorIndex + 1 <= T.Length - 1 Then
-                    T = T.Insert(CursorIndex + 1, e.KeyChar)
+            If CursorIndex <> m_Text.Length - 1 Then
+                If CursorIndex + 1 <= m_Text.Length - 1 Then
+                    m_Text = m_Text.Insert(CursorIndex + 1, e.KeyChar)
 
                 Else
-                    T += e.KeyChar
+                    m_Text += e.KeyChar
                 End If
                 If Done = False Then
                     SetCurrentPos(CursorIndex + 1, Gh)
@@ -508,7 +508,7 @@ Imports System.Drawing
                     SetCurrentPos(CursorIndex, Gh)
                 End If
             Else
-                T += e.KeyChar
+                m_Text += e.KeyChar
                 If Done = False Then
                     SetCurrentPos(CursorIndex + 1, Gh)
                 Else
@@ -531,14 +531,14 @@ Imports System.Drawing
             Height = 25
         End If
         ' The old buffer and its Graphics are released before being rebuilt at the new size.
-        If Bbuff IsNot Nothing Then
-            Bbuff.Dispose()
+        If BuffGraphics IsNot Nothing Then
+            BuffGraphics.Dispose()
         End If
         If Buff IsNot Nothing Then
             Buff.Dispose()
         End If
         Buff = New Bitmap(Width, Height)
-        Bbuff = Drawing.Graphics.FromImage(Buff)
+        BuffGraphics = Drawing.Graphics.FromImage(Buff)
     End Sub
 
     Protected Overrides Sub OnGotFocus(ByVal e As System.EventArgs)
