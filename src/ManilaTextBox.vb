@@ -78,40 +78,40 @@ Imports System.Drawing
 
         'inserire il parametro con il testo da scrivire e rettangoli ..... 237 224 134
         If SelectStart <> SelectEnd Then
-            Dim B As Integer
-            Dim D As Integer
+            Dim EndX As Integer
+            Dim StartX As Integer
 
-            D = GetPointByIndex(SelectStart, e.Graphics)
-            B = GetPointByIndex(SelectEnd, e.Graphics)
+            StartX = GetPointByIndex(SelectStart, e.Graphics)
+            EndX = GetPointByIndex(SelectEnd, e.Graphics)
             If ScreenIsVGA() Then
-                BuffGraphics.FillRectangle(New SolidBrush(System.Drawing.Color.Gray), D, 10, B - D, 30)
+                BuffGraphics.FillRectangle(New SolidBrush(System.Drawing.Color.Gray), StartX, 10, EndX - StartX, 30)
             Else
-                BuffGraphics.FillRectangle(New SolidBrush(System.Drawing.Color.Gray), D, 5, B - D, 15)
+                BuffGraphics.FillRectangle(New SolidBrush(System.Drawing.Color.Gray), StartX, 5, EndX - StartX, 15)
             End If
         End If
-        Dim X As New SizeF
+        Dim TextSize As New SizeF
 
-        X = e.Graphics.MeasureString(m_Text, Font)
+        TextSize = e.Graphics.MeasureString(m_Text, Font)
         ' Text too wide: walk back from the last character, adding widths while the total stays
         ' under Width - 20, and show only that tail. For example, Width 200 with 25 characters of
         ' 10 px each: 17 fit (170 px), so J = 8 and drawing starts at index 8.
-        If X.Width > Width - 20 Then
-            Dim J As Integer = 0
-            Dim D As Integer = 0
+        If TextSize.Width > Width - 20 Then
+            Dim First As Integer = 0
+            Dim TailWidth As Integer = 0
             Dim Y As Integer
             For Y = m_Text.Length - 1 To 0 Step -1
-                If D + e.Graphics.MeasureString(m_Text.Substring(Y, 1), Font).Width < Width - 20 Then
-                    D += e.Graphics.MeasureString(m_Text.Substring(Y, 1), Font).Width
-                    J = Y
+                If TailWidth + e.Graphics.MeasureString(m_Text.Substring(Y, 1), Font).Width < Width - 20 Then
+                    TailWidth += e.Graphics.MeasureString(m_Text.Substring(Y, 1), Font).Width
+                    First = Y
                 Else
                     Exit For
                 End If
             Next
-            FirstVisible = J
+            FirstVisible = First
             If ScreenIsVGA() Then
-                BuffGraphics.DrawString(m_Text.Substring(J), Font, New SolidBrush(ForeColor), 10, 10)
+                BuffGraphics.DrawString(m_Text.Substring(First), Font, New SolidBrush(ForeColor), 10, 10)
             Else
-                BuffGraphics.DrawString(m_Text.Substring(J), Font, New SolidBrush(ForeColor), 5, 5)
+                BuffGraphics.DrawString(m_Text.Substring(First), Font, New SolidBrush(ForeColor), 5, 5)
             End If
         Else
             FirstVisible = 0
@@ -165,27 +165,27 @@ Imports System.Drawing
     Public Function GetIndexByPoint(ByVal XCoord As Integer, ByVal G As Graphics) As Integer
         Dim I, X As Integer
 
-        Dim X1, X2 As Integer
-        Dim Y11 As Integer = 10
+        Dim CharWidth, NextWidth As Integer
+        Dim CharX As Integer = 10
         If Not ScreenIsVGA() Then
-            Y11 = 5
+            CharX = 5
         End If
 
-        If XCoord <= 10 OrElse (m_Text <> "" AndAlso XCoord < Y11 + G.MeasureString(m_Text.Substring(FirstVisible, 1), Font).Width) Then
+        If XCoord <= 10 OrElse (m_Text <> "" AndAlso XCoord < CharX + G.MeasureString(m_Text.Substring(FirstVisible, 1), Font).Width) Then
             Return FirstVisible - 1
         Else
             I = FirstVisible
             For X = I To m_Text.Length - 2
-                X1 = G.MeasureString(m_Text.Substring(X, 1), Font).Width
-                X2 = G.MeasureString(m_Text.Substring(X + 1, 1), Font).Width
-                If XCoord >= Y11 + X1 And XCoord <= Y11 + X2 + X1 Then
+                CharWidth = G.MeasureString(m_Text.Substring(X, 1), Font).Width
+                NextWidth = G.MeasureString(m_Text.Substring(X + 1, 1), Font).Width
+                If XCoord >= CharX + CharWidth And XCoord <= CharX + NextWidth + CharWidth Then
                     If X > 0 Then
                         Return X
                     Else
                         Return 0
                     End If
                 Else
-                    Y11 += X1
+                    CharX += CharWidth
                 End If
             Next X
             Return m_Text.Length - 1
@@ -198,33 +198,33 @@ Imports System.Drawing
     ''' inside the first visible character gives the left inset and index FirstVisible - 1.
     ''' </summary>
     Public Function GetCurrentPos(ByVal XCoord As Integer, ByVal G As Graphics, ByVal UpdateSelection As Boolean) As Integer
-        Dim YD As Integer = 10
+        Dim CharX As Integer = 10
         If Not ScreenIsVGA() Then
-            YD = 5
+            CharX = 5
         End If
-        If XCoord <= YD OrElse m_Text = "" OrElse XCoord < YD + G.MeasureString(m_Text.Substring(FirstVisible, 1), Font).Width Then
+        If XCoord <= CharX OrElse m_Text = "" OrElse XCoord < CharX + G.MeasureString(m_Text.Substring(FirstVisible, 1), Font).Width Then
             If UpdateSelection Then
                 CursorIndex = FirstVisible - 1
             End If
-            Return YD
+            Return CharX
         End If
-        Dim X, X1, X2 As Integer
+        Dim X, CharWidth, NextWidth As Integer
         For X = 0 + FirstVisible To m_Text.Length - 2
-            X1 = G.MeasureString(m_Text.Substring(X, 1), Font).Width
-            X2 = G.MeasureString(m_Text.Substring(X + 1, 1), Font).Width
-            If XCoord >= YD + X1 And XCoord <= YD + X2 + X1 Then
+            CharWidth = G.MeasureString(m_Text.Substring(X, 1), Font).Width
+            NextWidth = G.MeasureString(m_Text.Substring(X + 1, 1), Font).Width
+            If XCoord >= CharX + CharWidth And XCoord <= CharX + NextWidth + CharWidth Then
                 If UpdateSelection Then
                     CursorIndex = X
                 End If
-                Return YD + X1
+                Return CharX + CharWidth
             Else
-                YD += X1
+                CharX += CharWidth
             End If
         Next X
         If UpdateSelection Then
             CursorIndex = m_Text.Length - 1
         End If
-        Return YD + G.MeasureString(m_Text(m_Text.Length - 1), Font).Width
+        Return CharX + G.MeasureString(m_Text(m_Text.Length - 1), Font).Width
     End Function
 
 
@@ -244,24 +244,24 @@ Imports System.Drawing
     ''' = 34. An index past the end stops at the end of the text.
     ''' </summary>
     Public Function GetPointByIndex(ByVal NumChar As Integer, ByVal G As Graphics) As Integer
-        Dim YD As Integer = 10
+        Dim CharX As Integer = 10
         If Not ScreenIsVGA() Then
-            YD = 5
+            CharX = 5
         End If
         If m_Text = "" Then
-            Return YD
+            Return CharX
         End If
         Dim X As Integer
         If NumChar <= m_Text.Length - 1 Then
             For X = 0 + FirstVisible To NumChar
-                YD += G.MeasureString(m_Text.Substring(X, 1), Font).Width
+                CharX += G.MeasureString(m_Text.Substring(X, 1), Font).Width
             Next X
         Else
             For X = 0 + FirstVisible To m_Text.Length - 1
-                YD += G.MeasureString(m_Text.Substring(X, 1), Font).Width
+                CharX += G.MeasureString(m_Text.Substring(X, 1), Font).Width
             Next X
         End If
-        Return YD
+        Return CharX
     End Function
 
     Dim cursorpos As Integer = 0
@@ -279,11 +279,11 @@ Imports System.Drawing
             ' 2 and 5 remove indices 3, 4 and 5. The selection is then cleared and the cursor put
             ' where the removed text began.
             m_Text = m_Text.Remove(SelectStart + 1, SelectEnd - SelectStart)
-            Dim Yx As New Bitmap(1, 1)
-            Dim Gh As Graphics = Drawing.Graphics.FromImage(Yx)
-            SetCurrentPos(SelectStart, Gh)
-            Gh.Dispose()
-            Yx.Dispose()
+            Dim MeasureBitmap As New Bitmap(1, 1)
+            Dim Measure As Graphics = Drawing.Graphics.FromImage(MeasureBitmap)
+            SetCurrentPos(SelectStart, Measure)
+            Measure.Dispose()
+            MeasureBitmap.Dispose()
             SelectStart = 0
             SelectEnd = 0
             SelectDirection = -1
@@ -296,13 +296,13 @@ Imports System.Drawing
     End Sub
     Public Sub Paste()
         Delete()
-        Dim C1 As String = GetClipboardText()
+        Dim ClipText As String = GetClipboardText()
         Dim X As Integer
         ' Each pasted character goes through the same path as typing, so insertion and cursor
         ' movement follow the key rules. A backspace or tab character in the clipboard acts as
         ' that key.
-        For X = 0 To C1.Length - 1
-            Dim E As New KeyPressEventArgs(C1.Chars(X))
+        For X = 0 To ClipText.Length - 1
+            Dim E As New KeyPressEventArgs(ClipText.Chars(X))
             OnKeyPress(E)
         Next
     End Sub
@@ -322,13 +322,13 @@ Imports System.Drawing
         MyBase.OnMouseUp(e)
 
         ' A 1x1 bitmap supplies a Graphics for MeasureString outside a paint event.
-        Dim Yx As New Bitmap(1, 1)
-        Dim Gh As Graphics = Drawing.Graphics.FromImage(Yx)
+        Dim MeasureBitmap As New Bitmap(1, 1)
+        Dim Measure As Graphics = Drawing.Graphics.FromImage(MeasureBitmap)
         ' Same cursor x at press and release is a tap: place the cursor and clear the selection.
         ' Otherwise the two x values are ordered so SelectStart <= SelectEnd before being turned
         ' into indices.
-        If GetCurrentPos(e.X, Gh, False) = GetCurrentPos(whendown.X, Gh, False) Then
-            cursorpos = GetCurrentPos(e.X, Gh, True)
+        If GetCurrentPos(e.X, Measure, False) = GetCurrentPos(whendown.X, Measure, False) Then
+            cursorpos = GetCurrentPos(e.X, Measure, True)
             SelectStart = 0
             SelectEnd = 0
             SelectDirection = -1
@@ -340,12 +340,12 @@ Imports System.Drawing
                 SelectStart = whendown.X
                 SelectEnd = e.X
             End If
-            SelectStart = GetIndexByPoint(SelectStart, Gh)
-            SelectEnd = GetIndexByPoint(SelectEnd, Gh)
-            SetCurrentPos(SelectEnd, Gh)
+            SelectStart = GetIndexByPoint(SelectStart, Measure)
+            SelectEnd = GetIndexByPoint(SelectEnd, Measure)
+            SetCurrentPos(SelectEnd, Measure)
         End If
-        Gh.Dispose()
-        Yx.Dispose()
+        Measure.Dispose()
+        MeasureBitmap.Dispose()
         Invalidate()
     End Sub
 
@@ -368,20 +368,20 @@ Imports System.Drawing
 
     Protected Overrides Sub OnKeyUp(ByVal e As System.Windows.Forms.KeyEventArgs)
         MyBase.OnKeyUp(e)
-        Dim Yx As New Bitmap(1, 1)
-        Dim Gh As Graphics = Drawing.Graphics.FromImage(Yx)
+        Dim MeasureBitmap As New Bitmap(1, 1)
+        Dim Measure As Graphics = Drawing.Graphics.FromImage(MeasureBitmap)
         If e.Shift = False Then
             If e.KeyData = Keys.Left Then
                 If CursorIndex <> -1 Then
-                    SetCurrentPos(CursorIndex - 1, Gh)
+                    SetCurrentPos(CursorIndex - 1, Measure)
                 Else
-                    SetCurrentPos(-1, Gh)
+                    SetCurrentPos(-1, Measure)
                 End If
                 SelectStart = 0
                 SelectEnd = 0
             ElseIf e.KeyData = Keys.Right Then
                 If CursorIndex <> m_Text.Length - 1 Then
-                    SetCurrentPos(CursorIndex + 1, Gh)
+                    SetCurrentPos(CursorIndex + 1, Measure)
                 End If
                 SelectStart = 0
                 SelectEnd = 0
@@ -403,7 +403,7 @@ Imports System.Drawing
                 End If
             Else
                 SelectEnd = SelectEnd - 1
-                SetCurrentPos(CursorIndex - 1, Gh)
+                SetCurrentPos(CursorIndex - 1, Measure)
                 If SelectEnd = SelectStart Then
                     SelectStart = 0
                     SelectEnd = 0
@@ -420,7 +420,7 @@ Imports System.Drawing
                         SelectEnd = SelectStart
                     End If
                     SelectEnd = SelectEnd + 1
-                    SetCurrentPos(CursorIndex + 1, Gh)
+                    SetCurrentPos(CursorIndex + 1, Measure)
                     SelectDirection = 1
                 End If
             Else
@@ -433,26 +433,26 @@ Imports System.Drawing
             End If
         End If
         Invalidate()
-        Gh.Dispose()
-        Yx.Dispose()
+        Measure.Dispose()
+        MeasureBitmap.Dispose()
     End Sub
 
     Protected Overrides Sub OnKeyPress(ByVal e As System.Windows.Forms.KeyPressEventArgs)
         MyBase.OnKeyPress(e)
-        Dim Y As Integer
+        Dim Inset As Integer
         If ScreenIsVGA() Then
-            Y = 10
+            Inset = 10
         Else
-            Y = 5
+            Inset = 5
         End If
 
         If e.KeyChar = vbBack Then
             ' Cursor at the left inset: nothing before it to delete.
-            If cursorpos <= Y Then
+            If cursorpos <= Inset Then
                 Return
             End If
-            Dim Yx As New Bitmap(1, 1)
-            Dim Gh As Graphics = Drawing.Graphics.FromImage(Yx)
+            Dim MeasureBitmap As New Bitmap(1, 1)
+            Dim Measure As Graphics = Drawing.Graphics.FromImage(MeasureBitmap)
 
             If SelectStart <> SelectEnd Then
                 Dim Si, Se As Integer
@@ -465,22 +465,22 @@ Imports System.Drawing
                 If CursorIndex > Si Then
                     ' Works out to Si. The cursor moves back only if it was after the removed
                     ' range.
-                    SetCurrentPos(CursorIndex - (CursorIndex - Si), Gh)
+                    SetCurrentPos(CursorIndex - (CursorIndex - Si), Measure)
                 End If
             Else
                 m_Text = m_Text.Remove(CursorIndex, 1)
-                SetCurrentPos(CursorIndex - 1, Gh)
+                SetCurrentPos(CursorIndex - 1, Measure)
             End If
-            Gh.Dispose()
-            Yx.Dispose()
+            Measure.Dispose()
+            MeasureBitmap.Dispose()
         ElseIf e.KeyChar = vbCr Then
             Return
         ElseIf e.KeyChar = vbTab Then
             ' Tab moves focus forward to the next control, wrapping at the end.
             Parent.SelectNextControl(Me, True, False, False, True)
         Else
-            Dim Yx As New Bitmap(1, 1)
-            Dim Gh As Graphics = Drawing.Graphics.FromImage(Yx)
+            Dim MeasureBitmap As New Bitmap(1, 1)
+            Dim Measure As Graphics = Drawing.Graphics.FromImage(MeasureBitmap)
             Dim Done As Boolean = False
             If SelectStart <> SelectEnd Then
                 Dim Si, Se As Integer
@@ -491,7 +491,7 @@ Imports System.Drawing
                 SelectEnd = 0
                 SelectDirection = -1
                 If CursorIndex > Si Then
-                    SetCurrentPos(CursorIndex - (CursorIndex - Si), Gh)
+                    SetCurrentPos(CursorIndex - (CursorIndex - Si), Measure)
                 End If
             End If
             ' Inserts after CursorIndex, or appends at the last index. The cursor advances one place.
@@ -503,20 +503,20 @@ Imports System.Drawing
                     m_Text += e.KeyChar
                 End If
                 If Done = False Then
-                    SetCurrentPos(CursorIndex + 1, Gh)
+                    SetCurrentPos(CursorIndex + 1, Measure)
                 Else
-                    SetCurrentPos(CursorIndex, Gh)
+                    SetCurrentPos(CursorIndex, Measure)
                 End If
             Else
                 m_Text += e.KeyChar
                 If Done = False Then
-                    SetCurrentPos(CursorIndex + 1, Gh)
+                    SetCurrentPos(CursorIndex + 1, Measure)
                 Else
-                    SetCurrentPos(CursorIndex, Gh)
+                    SetCurrentPos(CursorIndex, Measure)
                 End If
             End If
-            Gh.Dispose()
-            Yx.Dispose()
+            Measure.Dispose()
+            MeasureBitmap.Dispose()
         End If
         Invalidate()
 
