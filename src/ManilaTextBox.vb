@@ -89,12 +89,10 @@ Imports System.Drawing
                 BuffGraphics.FillRectangle(New SolidBrush(System.Drawing.Color.Gray), StartX, 5, EndX - StartX, 15)
             End If
         End If
-        Dim TextSize As New SizeF
-
-        TextSize = e.Graphics.MeasureString(m_Text, Font)
+        Dim TextSize As SizeF = e.Graphics.MeasureString(m_Text, Font)
         ' Text too wide: walk back from the last character, adding widths while the total stays
         ' under Width - 20, and show only that tail. For example, Width 200 with 25 characters of
-        ' 10 px each: 17 fit (170 px), so J = 8 and drawing starts at index 8.
+        ' 10 px each: 17 fit (170 px), so First = 8 and drawing starts at index 8.
         If TextSize.Width > Width - 20 Then
             Dim First As Integer = 0
             Dim TailWidth As Integer = 0
@@ -163,7 +161,7 @@ Imports System.Drawing
     ''' character it gives m_Text.Length - 1.
     ''' </summary>
     Public Function GetIndexByPoint(ByVal XCoord As Integer, ByVal G As Graphics) As Integer
-        Dim I, X As Integer
+        Dim X As Integer
 
         Dim CharWidth, NextWidth As Integer
         Dim CharX As Integer = 10
@@ -174,8 +172,7 @@ Imports System.Drawing
         If XCoord <= 10 OrElse (m_Text <> "" AndAlso XCoord < CharX + G.MeasureString(m_Text.Substring(FirstVisible, 1), Font).Width) Then
             Return FirstVisible - 1
         Else
-            I = FirstVisible
-            For X = I To m_Text.Length - 2
+            For X = FirstVisible To m_Text.Length - 2
                 CharWidth = G.MeasureString(m_Text.Substring(X, 1), Font).Width
                 NextWidth = G.MeasureString(m_Text.Substring(X + 1, 1), Font).Width
                 If XCoord >= CharX + CharWidth And XCoord <= CharX + NextWidth + CharWidth Then
@@ -463,9 +460,8 @@ Imports System.Drawing
                 SelectEnd = 0
                 SelectDirection = -1
                 If CursorIndex > Si Then
-                    ' Works out to Si. The cursor moves back only if it was after the removed
-                    ' range.
-                    SetCurrentPos(CursorIndex - (CursorIndex - Si), Measure)
+                    ' The cursor moves back only if it was after the removed range.
+                    SetCurrentPos(Si, Measure)
                 End If
             Else
                 m_Text = m_Text.Remove(CursorIndex, 1)
@@ -481,7 +477,6 @@ Imports System.Drawing
         Else
             Dim MeasureBitmap As New Bitmap(1, 1)
             Dim Measure As Graphics = Drawing.Graphics.FromImage(MeasureBitmap)
-            Dim Done As Boolean = False
             If SelectStart <> SelectEnd Then
                 Dim Si, Se As Integer
                 Si = SelectStart
@@ -491,7 +486,7 @@ Imports System.Drawing
                 SelectEnd = 0
                 SelectDirection = -1
                 If CursorIndex > Si Then
-                    SetCurrentPos(CursorIndex - (CursorIndex - Si), Measure)
+                    SetCurrentPos(Si, Measure)
                 End If
             End If
             ' Inserts after CursorIndex, or appends at the last index. The cursor advances one place.
@@ -502,18 +497,10 @@ Imports System.Drawing
                 Else
                     m_Text += e.KeyChar
                 End If
-                If Done = False Then
-                    SetCurrentPos(CursorIndex + 1, Measure)
-                Else
-                    SetCurrentPos(CursorIndex, Measure)
-                End If
+                SetCurrentPos(CursorIndex + 1, Measure)
             Else
                 m_Text += e.KeyChar
-                If Done = False Then
-                    SetCurrentPos(CursorIndex + 1, Measure)
-                Else
-                    SetCurrentPos(CursorIndex, Measure)
-                End If
+                SetCurrentPos(CursorIndex + 1, Measure)
             End If
             Measure.Dispose()
             MeasureBitmap.Dispose()

@@ -97,7 +97,7 @@ Partial Public Class ManilaTrackBar
         MyBase.OnMouseDown(e)
         ' Grab area is the 19x18 ball at its current position. XWhenPress keeps where on the ball
         ' it was taken, so a drag keeps that point under the pointer.
-        Dim R As New Rectangle(BallPosition, 0, 19, 18)
+        Dim R As New Rectangle(BallPosition, 0, BallSize.Width, BallSize.Height)
 
         If R.Contains(e.X, e.Y) Then
             _ispressed = True
